@@ -6,8 +6,6 @@ Imports System.Threading
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private int_Colourpages As Integer
-
     Public Sub StartClient()
         Dim clientSocket As System.Net.Sockets.TcpClient
         Dim networkStream As NetworkStream

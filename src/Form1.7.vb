@@ -494,7 +494,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub btnAdvert_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnAdvert_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdvert.DoubleClick
         Try
             If strmode = "Prepaid" Or strmode = "Debtor" Or strmode = "Contractor" Then
                 bl_topmost = False
