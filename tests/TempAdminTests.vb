@@ -1,0 +1,43 @@
+Imports AlvaTec
+
+Public Class TempAdminTests
+    ''' <summary>Double-clicks the timer window's advert label during a session.</summary>
+    Shared Function OpenTempAdmin() As frmtempadminPSWD
+        Dim client = Form()
+        UI(Sub() client.setMode("Prepaid"))
+        Later(Sub() GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(client.btnAdvert, {EventArgs.Empty}))
+        Return OpenForm(Of frmtempadminPSWD)()
+    End Function
+
+    <Fact>
+    Public Sub AWrongPasswordIsRefused()
+        Dim dlg = OpenTempAdmin()
+        Try
+            Assert.Equal("Wrong password!", UI(Function()
+                                                   dlg.txtpaswd.Text = "nope"
+                                                   dlg.btnOK.PerformClick()
+                                                   Return dlg.lblfeedback.Text
+                                               End Function))
+            Assert.False(UI(Function() dlg.lbltimeleft.Visible))
+        Finally
+            UI(Sub() dlg.btnCancel.PerformClick())
+            UI(Sub() Form().Returntologinscreen())
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheOverridePasswordStartsTheSixtySecondCountdown()
+        Dim dlg = OpenTempAdmin()
+        Try
+            UI(Sub()
+                   dlg.txtpaswd.Text = "override"
+                   dlg.btnOK.PerformClick()
+               End Sub)
+            Assert.Equal("Temporary admin count down", UI(Function() dlg.Text))
+            WaitFor(Function() dlg.lbltimeleft.Visible And (dlg.lbltimeleft.Text = "60" Or dlg.lbltimeleft.Text = "59"))
+        Finally
+            UI(Sub() dlg.btnCancel2.PerformClick())
+            UI(Sub() Form().Returntologinscreen())
+        End Try
+    End Sub
+End Class
