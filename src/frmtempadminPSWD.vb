@@ -35,6 +35,7 @@ Public Class frmtempadminPSWD
         Call Closeunwantedwindows()
         Timer1.Enabled = False
         Timer1.Dispose()
+        Me.Close()
         Me.Dispose()
     End Sub
 

@@ -35,8 +35,11 @@ Public Class TempAdminTests
                End Sub)
             Assert.Equal("Temporary admin count down", UI(Function() dlg.Text))
             WaitFor(Function() dlg.lbltimeleft.Visible And (dlg.lbltimeleft.Text = "60" Or dlg.lbltimeleft.Text = "59"))
-        Finally
             UI(Sub() dlg.btnCancel2.PerformClick())
+            ' Closing the countdown gives the timer window back to the customer.
+            WaitFor(Function() Form().Enabled And CBool(Field(Form(), "bl_topmost")))
+        Finally
+            If Not UI(Function() dlg.IsDisposed) Then UI(Sub() dlg.btnCancel2.PerformClick())
             UI(Sub() Form().Returntologinscreen())
         End Try
     End Sub
