@@ -377,7 +377,7 @@ Partial Public Class Form1
                                     RetVal = PostMessage(dblWnd, WM_CLOSE, 0, 0)
                                 ElseIf UCase(temp.Substring(0, 5)) = UCase("Adobe") Then
                                     RetVal = PostMessage(dblWnd, WM_CLOSE, 0, 0)
-                                ElseIf UCase(temp.Substring(0, 6)) = UCase("EVLATRA") Then
+                                ElseIf UCase(temp.Substring(0, 7)) = UCase("EVLATRA") Then
 
                                 Else
                                     RetVal = PostMessage(dblWnd, 18, 0, 0)
@@ -421,7 +421,7 @@ Partial Public Class Form1
                                     RetVal = PostMessage(dblWnd, WM_CLOSE, 0, 0)
                                 ElseIf UCase(temp.Substring(0, 5)) = UCase("Adobe") Then
                                     RetVal = PostMessage(dblWnd, WM_CLOSE, 0, 0)
-                                ElseIf UCase(temp.Substring(0, 6)) = UCase("EVLATRA") Then
+                                ElseIf UCase(temp.Substring(0, 7)) = UCase("EVLATRA") Then
 
                                 Else
                                     RetVal = PostMessage(dblWnd, 18, 0, 0)
