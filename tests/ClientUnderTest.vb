@@ -29,11 +29,18 @@ Public Module ClientUnderTest
     End Function
 
     Public Sub UI(ByVal action As Action)
-        Form.Invoke(action)
+        UI(Function()
+               action()
+               Return True
+           End Function)
     End Sub
 
+    ''' <summary>Runs on the UI thread; fails, rather than hangs, where that thread stays busy.</summary>
     Public Function UI(Of T)(ByVal getter As Func(Of T)) As T
-        Return CType(Form.Invoke(getter), T)
+        If Not Form.InvokeRequired Then Return getter()
+        Dim result = Form.BeginInvoke(getter)
+        Assert.True(result.AsyncWaitHandle.WaitOne(60000), "the UI thread is busy")
+        Return CType(Form.EndInvoke(result), T)
     End Function
 
     ''' <summary>Starts an action on the UI thread that opens a modal dialog, without waiting.</summary>

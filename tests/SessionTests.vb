@@ -244,7 +244,10 @@ Public Class SessionTests
                 Dim writer As New IO.BinaryWriter(order.GetStream())
                 writer.Write("newpass04noah")
                 writer.Flush()
-                WaitFor(Function() CType(New ClsMDBConn().getClientData(), String())(0) = "newpass")
+                ' The client closes the connection once the order is carried out.
+                order.ReceiveTimeout = 20000
+                Assert.Equal(0, order.GetStream().Read(New Byte(0) {}, 0, 1))
+                Assert.Equal("newpass", UI(Function() CType(New ClsMDBConn().getClientData(), String())(0)))
             End Using
         Finally
             UI(Sub() Call New ClsMDBConn().ChangeClientOverridePSWD("override"))
