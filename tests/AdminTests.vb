@@ -100,11 +100,8 @@ Public Class AdminTests
             UI(Sub() client.btnReturntologin.PerformClick())
             Assert.Equal(New Drawing.Point(300, 200), UI(Function() client.Panel1.Location))
         Finally
-            UI(Sub()
-                   Call New ClsMDBConn().updateClientData("override", "localhost", "8000", 232, 256, 0, 0, 0)
-                   getServerIPandPortNo()
-                   client.Returntologinscreen()
-               End Sub)
+            SettingsTests.RestoreShippedSettings()
+            UI(Sub() client.Returntologinscreen())
         End Try
     End Sub
 End Class

@@ -139,10 +139,7 @@ Public Class LockTests
                 Assert.False(IsClosed(console))
             Finally
                 Dispose(notes, console)
-                UI(Sub()
-                       Call New ClsMDBConn().updateClientData("override", "localhost", "8000", 232, 256, 0, 0, 0)
-                       getServerIPandPortNo()
-                   End Sub)
+                SettingsTests.RestoreShippedSettings()
             End Try
         End Using
     End Sub

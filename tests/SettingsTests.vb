@@ -7,8 +7,12 @@ Public Class SettingsTests
         Return UI(Function() CType(mdb.getClientData(), String()))
     End Function
 
+    ''' <summary>Puts back the shipped settings row, and the client's server address and port.</summary>
     Shared Sub RestoreShippedSettings()
-        UI(Sub() mdb.updateClientData("override", "localhost", "8000", 232, 256, 0, 0, 0))
+        UI(Sub()
+               mdb.updateClientData("override", "localhost", "8000", 232, 256, 0, 0, 0)
+               getServerIPandPortNo()
+           End Sub)
     End Sub
 
     <Fact>
