@@ -20,14 +20,16 @@ Public Class frmtempadminPSWD
     ''' window has just come to the front.
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        If strMode = "Counter" Then
-            Call Countdown()
-        End If
         ' This runs in both modes, so the foreground check keeps going while the countdown is
         ' shown.
         Call Closeunwantedwindows()
         TopMost = True
         Timer1.Enabled = True
+        ' The countdown comes last: when it runs out it unloads the form, and nothing may run on
+        ' the unloaded form after that.
+        If strMode = "Counter" Then
+            Call Countdown()
+        End If
     End Sub
 
     Sub unloadme()

@@ -46,11 +46,7 @@ Public Class LockTests
 
     <Fact>
     Public Sub TemporaryAdminLetsThemStayOpenUntilTheCountdownCloses()
-        Dim dlg = TempAdminTests.OpenTempAdmin()
-        UI(Sub()
-               dlg.txtpaswd.Text = "override"
-               dlg.btnOK.PerformClick()
-           End Sub)
+        Dim dlg = TempAdminTests.StartCountdown()
         Thread.Sleep(1500)
         Dim panel = OpenWindow("Control Panel")
         Try
@@ -58,6 +54,13 @@ Public Class LockTests
             Assert.False(IsClosed(panel))
             UI(Sub() dlg.btnCancel2.PerformClick())
             Focus("Control Panel")
+            WaitFor(Function() IsClosed(panel))
+            ' A countdown that runs out by itself gives the lock back too, once ShowDialog has
+            ' returned in btnAdvert_DoubleClick.
+            dlg = TempAdminTests.StartCountdown()
+            UI(Sub() dlg.GetType().GetField("intOriginaltime", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(dlg, 1000))
+            WaitFor(Function() CBool(Field(Form(), "bl_topmost")) And Form().Timer400.Enabled)
+            panel = OpenWindow("Control Panel")
             WaitFor(Function() IsClosed(panel))
         Finally
             Dispose(panel)

@@ -9,6 +9,16 @@ Public Class TempAdminTests
         Return OpenForm(Of frmtempadminPSWD)()
     End Function
 
+    ''' <summary>Opens the dialog and starts its countdown with the override password.</summary>
+    Shared Function StartCountdown() As frmtempadminPSWD
+        Dim dlg = OpenTempAdmin()
+        UI(Sub()
+               dlg.txtpaswd.Text = "override"
+               dlg.btnOK.PerformClick()
+           End Sub)
+        Return dlg
+    End Function
+
     <Fact>
     Public Sub AWrongPasswordIsRefused()
         Dim dlg = OpenTempAdmin()
@@ -27,12 +37,8 @@ Public Class TempAdminTests
 
     <Fact>
     Public Sub TheOverridePasswordStartsTheSixtySecondCountdown()
-        Dim dlg = OpenTempAdmin()
+        Dim dlg = StartCountdown()
         Try
-            UI(Sub()
-                   dlg.txtpaswd.Text = "override"
-                   dlg.btnOK.PerformClick()
-               End Sub)
             Assert.Equal("Temporary admin count down", UI(Function() dlg.Text))
             WaitFor(Function() dlg.lbltimeleft.Visible And (dlg.lbltimeleft.Text = "60" Or dlg.lbltimeleft.Text = "59"))
             UI(Sub() dlg.btnCancel2.PerformClick())
