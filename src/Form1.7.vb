@@ -41,7 +41,7 @@ Partial Public Class Form1
                 TimerUploadusedTime.Enabled = True
             End If
 
-            If Me.Text <> hhmmssformat Then
+            If Me.lbltime2.Text <> hhmmssformat Then
                 Me.Text = hhmmssformat + " /pswd:" + Trim(txtTop.Text)
                 Me.lbltime2.Text = hhmmssformat
                 Me.lblbandwidth2.Text = Format(newMB / 1000000, "#0.0") + " MB"
@@ -112,7 +112,7 @@ Partial Public Class Form1
                 TimerUploadusedTime.Enabled = True
             End If
 
-            If Me.Text <> hhmmssformat Then
+            If Me.lbltime2.Text <> hhmmssformat Then
                 Me.Text = hhmmssformat + " / " + g_username
                 Me.lbltime2.Text = hhmmssformat
                 Me.lblbandwidth2.Text = Format(newMB / 1000000, "#0.0") + " MB"

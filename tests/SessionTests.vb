@@ -111,11 +111,15 @@ Public Class SessionTests
                 Dim splash = OpenForm(Of frmSplash)()
                 Assert.Equal("5 Minutes left!", UI(Function() splash.lblmesg.Text))
                 Assert.True(g_blsplashontop)
-                For Each open In Application.OpenForms.OfType(Of frmSplash).ToList()
-                    UI(Sub() open.btnOK.PerformClick())
-                Next
+                ' Both 500 ms ticks of second 300 have run once the time left is below it.
+                WaitFor(Function() g_newtime < 300)
+                Assert.Single(Application.OpenForms.OfType(Of frmSplash))
+                UI(Sub() splash.btnOK.PerformClick())
                 Assert.False(g_blsplashontop)
             Finally
+                For Each open In Application.OpenForms.OfType(Of frmSplash).ToList()
+                    UI(Sub() open.Close())
+                Next
                 EndSession(server)
             End Try
         End Using
