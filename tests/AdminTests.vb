@@ -1,17 +1,6 @@
 Imports AlvaTec
 
 Public Class AdminTests
-    Shared Sub LogOnAsAdmin(ByVal password As String)
-        Dim client = Form()
-        UI(Sub()
-               client.Returntologinscreen()
-               client.RdoHaveContract.Checked = True
-               client.txtTop.Text = "admin"
-               client.txtBottom.Text = password
-               client.cmdlogon.PerformClick()
-           End Sub)
-    End Sub
-
     Shared Function Save() As String
         Dim client = Form()
         Return UI(Function()
@@ -23,27 +12,27 @@ Public Class AdminTests
     <Fact>
     Public Sub AdminAndTheOverridePasswordOpenTheAdminScreenFilledFromTheSettings()
         Dim client = Form()
-        LogOnAsAdmin("override")
-        Assert.Equal("Clientadmin", UI(Function() Field(client, "strmode")))
+        SessionTests.LogOn(True, "admin", "override")
+        Assert.Equal("Clientadmin", Mode())
         Assert.True(UI(Function() client.GroupBoxClientAdmin.Visible And Not client.Panel1.Visible))
         Assert.Equal({"localhost", "232", "256"}, UI(Function() {client.txtServerName.Text, client.txtX.Text, client.txtY.Text}))
         Assert.False(UI(Function() client.chkDisableDisclaimer.Checked Or client.chkDisablePicture.Checked Or client.chkCloseprogms.Checked))
         UI(Sub() client.btnReturntologin.PerformClick())
-        Assert.Equal("Coverscreen", UI(Function() Field(client, "strmode")))
+        Assert.Equal("Coverscreen", Mode())
     End Sub
 
     <Fact>
     Public Sub AWrongOverridePasswordKeepsTheCoverScreen()
         Dim client = Form()
-        LogOnAsAdmin("nope")
+        SessionTests.LogOn(True, "admin", "nope")
         Assert.Equal("Wrong password!", UI(Function() client.lblfeedback.Text))
-        Assert.Equal("Coverscreen", UI(Function() Field(client, "strmode")))
+        Assert.Equal("Coverscreen", Mode())
     End Sub
 
     <Fact>
     Public Sub SaveChecksTheBoxesInOrder()
         Dim client = Form()
-        LogOnAsAdmin("override")
+        SessionTests.LogOn(True, "admin", "override")
         Try
             UI(Sub() client.txtServerName.Text = "")
             Assert.Equal("Name or IP Address required!", Save())
@@ -71,7 +60,7 @@ Public Class AdminTests
                    client.txtY.Text = "y"
                End Sub)
             Assert.Equal("Y coordinate must be numeric!", Save())
-            Assert.Equal("Clientadmin", UI(Function() Field(client, "strmode")))
+            Assert.Equal("Clientadmin", Mode())
         Finally
             UI(Sub() client.Returntologinscreen())
         End Try
@@ -80,7 +69,7 @@ Public Class AdminTests
     <Fact>
     Public Sub AGoodSaveIsReadBackAndMovesTheLoginBox()
         Dim client = Form()
-        LogOnAsAdmin("override")
+        SessionTests.LogOn(True, "admin", "override")
         Try
             UI(Sub()
                    client.txtServerName.Text = " 127.0.0.1 "
@@ -89,12 +78,12 @@ Public Class AdminTests
                    client.chkCloseprogms.Checked = True
                End Sub)
             Save()
-            Assert.Equal("Coverscreen", UI(Function() Field(client, "strmode")))
+            Assert.Equal("Coverscreen", Mode())
             Assert.Equal(New Drawing.Point(300, 200), UI(Function() client.Panel1.Location))
             Assert.Equal({"override", "127.0.0.1", "8000", "300", "200", "1", "False", "False"}, UI(Function() CType(New ClsMDBConn().getClientData(), String())))
             Assert.Equal({"127.0.0.1", "1"}, UI(Function() {str_ipno, CStr(int_closeApplications)}))
 
-            LogOnAsAdmin("override")
+            SessionTests.LogOn(True, "admin", "override")
             UI(Sub() client.btnDefault.PerformClick())
             Assert.Equal({"232", "256"}, UI(Function() {client.txtX.Text, client.txtY.Text}))
             UI(Sub() client.btnReturntologin.PerformClick())

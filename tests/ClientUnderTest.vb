@@ -77,6 +77,11 @@ Public Module ClientUnderTest
         Return message
     End Function
 
+    ''' <summary>Form1's strmode: Coverscreen, Prepaid, Contractor, Clientadmin...</summary>
+    Public Function Mode() As String
+        Return UI(Function() CStr(Field(Form(), "strmode")))
+    End Function
+
     Public Function Field(ByVal owner As Object, ByVal name As String) As Object
         Return owner.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(owner)
     End Function

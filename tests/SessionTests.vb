@@ -4,10 +4,6 @@ Imports AlvaTec
 Public Class SessionTests
     Shared ReadOnly PC As String = SystemInformation.ComputerName
 
-    Shared Function Mode() As String
-        Return UI(Function() CStr(Field(Form(), "strmode")))
-    End Function
-
     ''' <summary>Types into the cover screen's login box and clicks OK.</summary>
     Shared Sub LogOn(ByVal contract As Boolean, ByVal top As String, Optional ByVal bottom As String = "", Optional ByVal wait As Boolean = True)
         Dim client = Form()
@@ -29,7 +25,7 @@ Public Class SessionTests
 
     Shared Sub EndSession(ByVal server As FakeServer)
         UI(Sub() Form().bl_logoff = True)
-        WaitFor(Function() CStr(Field(Form(), "strmode")) = "Coverscreen")
+        WaitFor(Function() Mode() = "Coverscreen")
         server.Dispose()
     End Sub
 
@@ -77,7 +73,7 @@ Public Class SessionTests
             LogOn(False, "ticket1")
             server.Answers("02") = "LLogoff,LLogoff"
             UI(Sub() client.prepaidUploadusedtimeRoutine())
-            WaitFor(Function() CStr(Field(client, "strmode")) = "Coverscreen")
+            WaitFor(Function() Mode() = "Coverscreen")
             Assert.StartsWith("ticket1," & PC & ",", server.NextRequest("04"))
         End Using
     End Sub
@@ -89,7 +85,7 @@ Public Class SessionTests
             LogOn(False, "ticket1")
             Later(Sub() client.cmdLogoff.PerformClick())
             Assert.Contains("log off", AnswerMessageBox(DialogResult.Yes))
-            WaitFor(Function() CStr(Field(client, "strmode")) = "Coverscreen")
+            WaitFor(Function() Mode() = "Coverscreen")
             Assert.StartsWith("ticket1," & PC & ",", server.NextRequest("04"))
         End Using
     End Sub
@@ -129,7 +125,7 @@ Public Class SessionTests
     Public Sub PaidAlreadyAnswersOtherThanYes()
         Using server As New FakeServer("01", "NO,")
             LogOn(False, "nope")
-            Assert.Equal({"Wrong password!", "Coverscreen"}, UI(Function() {Form().lblfeedback.Text, CStr(Field(Form(), "strmode"))}))
+            Assert.Equal({"Wrong password!", "Coverscreen"}, UI(Function() {Form().lblfeedback.Text, Mode()}))
             server.Answers("01") = "NOPC,"
             LogOn(False, "ticket1", wait:=False)
             Assert.Contains("This PC is called: " & PC, AnswerMessageBox(DialogResult.OK))
@@ -224,7 +220,7 @@ Public Class SessionTests
                 LogOn(False, "ticket1", wait:=False)
                 Dim dlg = OpenForm(Of frmDisclaimer)()
                 UI(Sub() dlg.btnAccept.PerformClick())
-                WaitFor(Function() CStr(Field(client, "strmode")) = "Prepaid")
+                WaitFor(Function() Mode() = "Prepaid")
                 UI(Sub() client.bl_logoff = True)
                 server.NextRequest("04")
 
@@ -232,7 +228,7 @@ Public Class SessionTests
                 dlg = OpenForm(Of frmDisclaimer)()
                 UI(Sub() dlg.btnDeny.PerformClick())
                 Assert.StartsWith("ticket1," & PC & ",", server.NextRequest("04"))
-                WaitFor(Function() CStr(Field(client, "strmode")) = "Coverscreen" And client.Visible)
+                WaitFor(Function() Mode() = "Coverscreen" And client.Visible)
             Finally
                 IO.File.Delete(disclaimer)
                 EndSession(server)

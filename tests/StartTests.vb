@@ -3,7 +3,7 @@ Public Class StartTests
     Public Sub StartsOnTheCoverScreenWithTheLoginBoxAtTheSettingsPosition()
         Dim client = Form()
         UI(Sub() client.Returntologinscreen())
-        Assert.Equal("Coverscreen", UI(Function() Field(client, "strmode")))
+        Assert.Equal("Coverscreen", Mode())
         Assert.True(UI(Function() client.Panel1.Visible And client.cmdlogon.Visible And client.rdopaidalready.Checked))
         Assert.Equal(New Drawing.Point(232, 256), UI(Function() client.Panel1.Location))
         Assert.Contains(SystemInformation.ComputerName, UI(Function() client.txtPCNAME.Text))
