@@ -521,6 +521,9 @@ Partial Public Class Form1
                 Dim ct As Thread = Thread.CurrentThread()
                 'Accepts a connection
                 listenerSocket = Listener.AcceptSocket()
+                ' Orders are carried out only when they come from EvlaTra Server, the address of the
+                ' settings' ServerName.
+                Dim fromServer As Boolean = System.Net.Dns.GetHostAddresses(str_ipno).Contains(CType(listenerSocket.RemoteEndPoint, System.Net.IPEndPoint).Address)
                 'Binds the socket to a stream descriptor for communication
                 NetworkStream = New NetworkStream(listenerSocket)
                 myBinaryReader = New BinaryReader(NetworkStream)
@@ -542,9 +545,9 @@ Partial Public Class Form1
                     End If
                     myBC = myBC.Remove(n_Elements - 4, 4)
                     n_Elements = myBC.Length
-                    If odd = True Then
+                    If odd = True And fromServer Then
                         Dim byte5 As Integer
-                        SyncLock ct
+                        SyncLock Listener
                             byte5 = myBC.Substring(n_Elements - 2)
                             myBC = myBC.Remove(n_Elements - 2, 2)
                             If byte5 = 1 Then
@@ -570,7 +573,7 @@ Partial Public Class Form1
                     End If
                     Exit While
                 End While
-                SyncLock ct
+                SyncLock Listener
                     ActiveThreads -= 1
                 End SyncLock
                 myBinaryWriter.Close()
@@ -598,7 +601,7 @@ Partial Public Class Form1
             Dim ts As ThreadStart = New ThreadStart(AddressOf ProcessRequest)
             T = New Thread(ts)
             T.Start()
-            SyncLock T
+            SyncLock Listener
                 ActiveThreads += 1
             End SyncLock
             TimerListener.Enabled = True

@@ -239,16 +239,24 @@ Public Class SessionTests
     <Fact>
     Public Sub TheServersOrderChangesTheOverridePassword()
         Form()
+        Dim Send = Sub(order As String, fromAddress As String)
+                       Using connection As New Net.Sockets.TcpClient(New Net.IPEndPoint(Net.IPAddress.Parse(fromAddress), 0))
+                           connection.Connect("127.0.0.1", 8001)
+                           Dim writer As New IO.BinaryWriter(connection.GetStream())
+                           writer.Write(order)
+                           writer.Flush()
+                           ' The client closes the connection once it has dealt with the order.
+                           connection.ReceiveTimeout = 20000
+                           Assert.Equal(0, connection.GetStream().Read(New Byte(0) {}, 0, 1))
+                       End Using
+                   End Sub
         Try
-            Using order As New Net.Sockets.TcpClient("127.0.0.1", 8001)
-                Dim writer As New IO.BinaryWriter(order.GetStream())
-                writer.Write("newpass04noah")
-                writer.Flush()
-                ' The client closes the connection once the order is carried out.
-                order.ReceiveTimeout = 20000
-                Assert.Equal(0, order.GetStream().Read(New Byte(0) {}, 0, 1))
-                Assert.Equal("newpass", UI(Function() CType(New ClsMDBConn().getClientData(), String())(0)))
-            End Using
+            Send("newpass04noah", "127.0.0.1")
+            Assert.Equal("newpass", UI(Function() CType(New ClsMDBConn().getClientData(), String())(0)))
+            ' The settings name localhost as the server: an order from another address is not
+            ' carried out.
+            Send("other04noah", "127.0.0.2")
+            Assert.Equal("newpass", UI(Function() CType(New ClsMDBConn().getClientData(), String())(0)))
         Finally
             UI(Sub() Call New ClsMDBConn().ChangeClientOverridePSWD("override"))
         End Try
