@@ -640,6 +640,7 @@ Partial Public Class Form1
             Rvbandanswer = MsgBox(strQuestion, 36)
             bl_logoffdialogue = False
             bl_topmost = True
+            Timer400.Enabled = True
             If Rvbandanswer = 6 Then    ' User chose Yes.
                 ' This handler only sets flags. It puts the paid-already option back for the next
                 ' customer and raises bl_logoff.

@@ -79,10 +79,16 @@ Public Class SessionTests
     End Sub
 
     <Fact>
-    Public Sub LogOffAnsweredYesEndsTheSession()
+    Public Sub LogOffAnsweredNoKeepsTheLockAndYesEndsTheSession()
         Dim client = Form()
         Using server As New FakeServer("01", "YES,3600,0,0,0,0,FALSE,0,0,0")
             LogOn(False, "ticket1")
+            ' Timer400 stops at a tick while the question is open, and starts again at No.
+            Later(Sub() client.cmdLogoff.PerformClick())
+            Thread.Sleep(2000)
+            AnswerMessageBox(DialogResult.No)
+            WaitFor(Function() client.Timer400.Enabled)
+            Assert.Equal("Prepaid", Mode())
             Later(Sub() client.cmdLogoff.PerformClick())
             Assert.Contains("log off", AnswerMessageBox(DialogResult.Yes))
             WaitFor(Function() Mode() = "Coverscreen")
