@@ -15,6 +15,7 @@ Partial Public Class Form1
             bl_StartClient = False
             clientSocket = New System.Net.Sockets.TcpClient()
             clientSocket.Connect(str_ipno, int_potNo)  'Connect using IP and port from server settings
+            clientSocket.ReceiveTimeout = 12000 'a read waits no longer than the 12 seconds of the loop below
         Catch ex As Exception
             lblfeedback.Text = "Can't connect to server!"
             TimerDeletefeedback.Enabled = True
@@ -124,7 +125,7 @@ Partial Public Class Form1
         Catch
 
             Try
-                ckSreader.Close()
+                If ckSreader IsNot Nothing Then ckSreader.Close()
                 ckSwriter.Close()
                 networkStream.Close()
                 clientSocket.Close()
@@ -145,6 +146,7 @@ Partial Public Class Form1
             bl_StartClientDebtor = False
             clientSocket = New System.Net.Sockets.TcpClient()
             clientSocket.Connect(str_ipno, int_potNo)  'Connect using IP and port from server settings
+            clientSocket.ReceiveTimeout = 12000 'a read waits no longer than the 12 seconds of the loop below
         Catch ex As Exception
             lblfeedback.Text = "Can't connect to server!"
             TimerDeletefeedback.Enabled = True
@@ -202,7 +204,7 @@ Partial Public Class Form1
             clientSocket.Close()
         Catch
             Try
-                ckSreader.Close()
+                If ckSreader IsNot Nothing Then ckSreader.Close()
                 ckSwriter.Close()
                 networkStream.Close()
                 clientSocket.Close()
@@ -323,7 +325,9 @@ Partial Public Class Form1
         clientSocket = New System.Net.Sockets.TcpClient()
         Try
             clientSocket.Connect(str_ipno, int_potNo)  'Connect using IP and port from server settings
+            clientSocket.ReceiveTimeout = 5000 'a read waits no longer than the 5 seconds of the loop below
         Catch ex As Exception
+            clientSocket.Close()
             If strmode = "Prepaid" Then
                 TimerUploadusedTime.Enabled = True
             Else
@@ -345,7 +349,7 @@ Partial Public Class Form1
             Datagram = Datagram & "02dzin"
 
             ckSwriter.Write(Datagram)
-            Dim sdel As DateTime
+            Dim sdel As DateTime = Now
             Do
                 Application.DoEvents()
 
@@ -398,7 +402,7 @@ Partial Public Class Form1
                     TimerUploadusedTime.Enabled = False
                 End If
 
-                ckSreader.Close()
+                If ckSreader IsNot Nothing Then ckSreader.Close()
                 ckSwriter.Close()
                 networkStream.Close()
                 clientSocket.Close()
@@ -415,7 +419,9 @@ Partial Public Class Form1
         clientSocket = New System.Net.Sockets.TcpClient()
         Try
             clientSocket.Connect(str_ipno, int_potNo)  'Connect using IP and port from server settings
+            clientSocket.ReceiveTimeout = 5000 'a read waits no longer than the 5 seconds of the loop below
         Catch ex As Exception
+            clientSocket.Close()
             If strmode = "Debtor" Then
                 TimerUploadusedTime.Enabled = True
             Else
@@ -432,7 +438,7 @@ Partial Public Class Form1
             Datagram = Trim(txtTop.Text) & "," & SystemInformation.ComputerName & "," & newtime
             Datagram = Datagram & "06dzin"
             ckSwriter.Write(Datagram)
-            Dim sdel As DateTime
+            Dim sdel As DateTime = Now
             Do
                 Application.DoEvents()
                 networkStream = clientSocket.GetStream
@@ -463,7 +469,7 @@ Partial Public Class Form1
                 Else
                     TimerUploadusedTime.Enabled = False
                 End If
-                ckSreader.Close()
+                If ckSreader IsNot Nothing Then ckSreader.Close()
                 ckSwriter.Close()
                 networkStream.Close()
                 clientSocket.Close()

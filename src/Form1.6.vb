@@ -14,7 +14,9 @@ Partial Public Class Form1
         Dim client2 As TcpClient = New TcpClient
         Try
             client2.Connect(str_ipno, int_potNo)
+            client2.ReceiveTimeout = 5000 'a read waits no longer than the 5 seconds of the loop below
         Catch 'this part included to avoid crash when server not running yet.
+            client2.Close()
             If strmode = "Contractor" Then
                 TimerUploadusedTime.Enabled = True
             Else
@@ -78,7 +80,7 @@ Partial Public Class Form1
                 Else
                     TimerUploadusedTime.Enabled = False
                 End If
-                reader2.Close()
+                If reader2 IsNot Nothing Then reader2.Close()
                 writer.Close()
                 stream2.Close() 'close all your connections
                 client2.Close()
@@ -316,6 +318,7 @@ Partial Public Class Form1
         Dim client2 As TcpClient = New TcpClient
         Try
             client2.Connect(str_ipno, int_potNo)
+            client2.Close()
             lblfeedback.Text = "Can't unblock if server is running!"
             TimerDeletefeedback.Enabled = True
         Catch
@@ -329,6 +332,7 @@ Partial Public Class Form1
         Dim client8 As TcpClient = New TcpClient
         Try
             client8.Connect(str_ipno, int_potNo)
+            client8.ReceiveTimeout = 12000 'a read waits no longer than the 12 seconds of the loop below
         Catch
             lblfeedback.Text = "Can't connect to server!"
             TimerDeletefeedback.Enabled = True
@@ -430,7 +434,7 @@ Partial Public Class Form1
             client8.Close()
         Catch
             Try
-                reader.Close()
+                If reader IsNot Nothing Then reader.Close()
                 writer8.Close()
                 stream8.Close() 'close all your connections
                 client8.Close()

@@ -228,10 +228,11 @@ Partial Public Class Form1
         Dim clientConnection As New TcpClient()
         Try
             clientConnection.Connect(str_ipno, int_potNo)
+            clientConnection.ReceiveTimeout = 12000 'a read waits no longer than the 12 seconds of the loop below
         Catch
             Me.lblFeedbackB.Text = "Can't connect to server!"
             TimerDeletefeedback.Enabled = True
-            Return True
+            Return False
         End Try
 
         Try
@@ -303,7 +304,7 @@ Partial Public Class Form1
             Return False
         Catch
             Try
-                myBinaryReader.Close()
+                If myBinaryReader IsNot Nothing Then myBinaryReader.Close()
                 myBinaryWriter.Close()
                 NetworkStream.Close()
                 clientConnection.Close()

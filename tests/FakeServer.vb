@@ -5,12 +5,14 @@ Imports System.Net.Sockets
 
 ''' <summary>
 ''' A listener in the test on the client's server port (localhost:8000): it records each request
-''' and answers it with the answer set for its two-digit code, if any.
+''' and answers it with the answer set for its two-digit code, if any. An answer set to Nothing
+''' keeps the connection open and unanswered until the server is disposed.
 ''' </summary>
 Public Class FakeServer
     Implements IDisposable
     ReadOnly listener As New TcpListener(IPAddress.Loopback, 8000)
     ReadOnly requests As New BlockingCollection(Of String)
+    ReadOnly unanswered As New ConcurrentBag(Of TcpClient)
     Public ReadOnly Answers As New ConcurrentDictionary(Of String, String)
 
     Public Sub New(ByVal code As String, ByVal answer As String)
@@ -24,11 +26,17 @@ Public Class FakeServer
     Sub Serve()
         Try
             Do
-                Using connection = listener.AcceptTcpClient()
-                    Dim request = New BinaryReader(connection.GetStream()).ReadString()
-                    requests.Add(request)
-                    Dim answer As String = Nothing
-                    If Answers.TryGetValue(request.Substring(request.Length - 6, 2), answer) Then
+                Dim connection = listener.AcceptTcpClient()
+                Dim request = New BinaryReader(connection.GetStream()).ReadString()
+                requests.Add(request)
+                Dim answer As String = Nothing
+                Dim found = Answers.TryGetValue(request.Substring(request.Length - 6, 2), answer)
+                If found And answer Is Nothing Then
+                    unanswered.Add(connection)
+                    Continue Do
+                End If
+                Using connection
+                    If found Then
                         Dim writer As New BinaryWriter(connection.GetStream())
                         writer.Write(answer)
                         writer.Flush()
@@ -50,5 +58,8 @@ Public Class FakeServer
 
     Public Sub Dispose() Implements IDisposable.Dispose
         listener.Stop()
+        For Each connection In unanswered
+            connection.Close()
+        Next
     End Sub
 End Class

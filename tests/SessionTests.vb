@@ -60,6 +60,10 @@ Public Class SessionTests
                 Assert.Equal(PC & ",ticket1,", server.NextRequest("03"))
                 WaitFor(Function() client.lbltime2.Text.StartsWith("01:09"))
                 Assert.Equal("Bandwidth used", UI(Function() client.lblbandwidthlimit2.Text))
+                ' A server that takes the upload and never answers holds it for 5 seconds at most.
+                server.Answers("02") = Nothing
+                UI(Sub() client.prepaidUploadusedtimeRoutine())
+                Assert.Equal("Prepaid", Mode())
             Finally
                 EndSession(server)
             End Try
@@ -140,6 +144,10 @@ Public Class SessionTests
             Assert.Contains("not EvlaTra Server Postpaid", AnswerMessageBox(DialogResult.OK))
             WaitFor(Function() Form().Enabled)
             Assert.Equal("Coverscreen", Mode())
+            ' A server that never answers: the login gives up after the 12 seconds of its wait.
+            server.Answers("01") = Nothing
+            LogOn(False, "ticket1")
+            Assert.Equal("Coverscreen", Mode())
         End Using
         LogOn(False, "ticket1")
         Assert.Equal("Can't connect to server!", UI(Function() Form().lblfeedback.Text))
@@ -160,6 +168,9 @@ Public Class SessionTests
                 Assert.StartsWith("alice," & PC & ",", server.NextRequest("09"))
                 Assert.Equal(PC & ",alice,1,", server.NextRequest("10"))
                 WaitFor(Function() client.lbltime2.Text.StartsWith("01:00") And client.lblbandwidth2.Text = "6.0 MB")
+                server.Answers("09") = Nothing
+                UI(Sub() client.ContractUploadusedtimeRoutine())
+                Assert.Equal("Contractor", Mode())
                 server.Answers("09") = "LLogoff,LLogoff"
                 UI(Sub() client.ContractUploadusedtimeRoutine())
                 Assert.StartsWith(PC & ",alice,", server.NextRequest("11"))
@@ -175,6 +186,9 @@ Public Class SessionTests
             Assert.Equal("Time expired!", LogOnAndRead(True))
             server.Answers("08") = "WRG,"
             Assert.Equal("Wrong password!", LogOnAndRead(True))
+            Assert.Equal("Coverscreen", Mode())
+            server.Answers("08") = Nothing
+            LogOnAndRead(True)
             Assert.Equal("Coverscreen", Mode())
         End Using
     End Sub
@@ -192,13 +206,16 @@ Public Class SessionTests
                                        Return client.lblFeedbackB.Text
                                    End Function)
                      End Function
+        UI(Sub()
+               client.Returntologinscreen()
+               client.RdoHaveContract.Checked = True
+               client.rdoChangepswd.Checked = True
+           End Sub)
+        Assert.True(UI(Function() client.GroupBox1.Visible))
+        ' With the server down the box stays open for another try.
+        Assert.Equal("Can't connect to server!", Change("alice", "a", "b", "b"))
+        Assert.True(UI(Function() client.GroupBox1.Visible))
         Using server As New FakeServer("12", "2,")
-            UI(Sub()
-                   client.Returntologinscreen()
-                   client.RdoHaveContract.Checked = True
-                   client.rdoChangepswd.Checked = True
-               End Sub)
-            Assert.True(UI(Function() client.GroupBox1.Visible))
             Assert.Equal("Username required!", Change("", "a", "b", "b"))
             Assert.Equal("Old password required!", Change("alice", "", "b", "b"))
             Assert.Equal("New password required!", Change("alice", "a", "", "b"))
@@ -210,6 +227,9 @@ Public Class SessionTests
             Assert.Equal("Wrong old password!", Change("alice", "a", "b", "b"))
             server.Answers("12") = "4,"
             Assert.Equal("System error!", Change("alice", "a", "b", "b"))
+            server.Answers("12") = Nothing
+            Change("alice", "a", "b", "b")
+            Assert.True(UI(Function() client.GroupBox1.Visible))
             server.Answers("12") = "1,"
             Assert.Equal("Password changed!", Change("alice", "a", "b", "b"))
             Assert.True(UI(Function() client.Panel1.Visible And Not client.GroupBox1.Visible))
