@@ -318,6 +318,7 @@ ByVal [Value] As Object) As Boolean
             End If
 
             RegKey.SetValue(ValueName, [Value])
+            RegKey.Close()
 
             Return True
         Catch ex As Exception
@@ -593,13 +594,14 @@ ByVal [Value] As Object) As Boolean
     Private Sub btnTestConnection_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestConnection.Click
 
 
+        Dim tcpClient As New System.Net.Sockets.TcpClient()
         Try
-            Dim tcpClient As New System.Net.Sockets.TcpClient()
             If Trim(txtServerName.Text) = "" Then
                 lbltestconnection.ForeColor = Color.Red
                 lbltestconnection.Text = "Name or IP address cannot be empty!"
                 txtServerName.Focus()
                 TimerDeletefeedback.Enabled = True
+                tcpClient.Close()
                 Return
             End If
 
@@ -616,6 +618,7 @@ ByVal [Value] As Object) As Boolean
             clsMDBConn.updateServerName(Trim(txtServerName.Text))
 
         Catch
+            tcpClient.Close()
             lbltestconnection.ForeColor = Color.Red
             lbltestconnection.Text = "Connection failed!"
             TimerDeletefeedback.Enabled = True

@@ -24,6 +24,7 @@ Partial Public Class Form1
             For Each objItem In objWMIService.InstancesOf("Win32_OperatingSystem")
                 intReturnValue = objItem.Win32Shutdown(12, 0)
                 If intReturnValue Then
+                    MsgBox("Win32Shutdown failed with code " & intReturnValue)
                 End If
             Next
         Catch ex As Exception

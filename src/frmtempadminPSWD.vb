@@ -69,7 +69,7 @@ Public Class frmtempadminPSWD
     End Sub
 
     Private Sub btnRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefresh.Click
-        ' Puts the counter back to a full 60000, giving another 120 countdown ticks.
+        ' Puts the counter back to a full 60000, giving another minute of countdown.
         intOriginaltime = 60000
     End Sub
 
@@ -79,9 +79,9 @@ Public Class frmtempadminPSWD
         If lbltimeleft.Text <> Format(intOriginaltime / 1000, "#0") Then
             lbltimeleft.Text = Format(intOriginaltime / 1000, "#0")
         End If
-        ' Each tick takes 500 off, so 60000 lasts 120 ticks. The form unloads on the first tick
-        ' that drops the value below zero.
-        intOriginaltime = intOriginaltime - 500
+        ' Each tick takes the timer's interval off, so 60000 lasts a minute. The form unloads on
+        ' the first tick that drops the value below zero.
+        intOriginaltime = intOriginaltime - Timer1.Interval
         If intOriginaltime < 0 Then
             Call unloadme()
         End If
