@@ -519,7 +519,6 @@ Partial Public Class Form1
         Dim odd As Boolean = False
         Do
             Try
-                Dim ct As Thread = Thread.CurrentThread()
                 'Accepts a connection
                 listenerSocket = Listener.AcceptSocket()
                 ' Orders are carried out only when they come from EvlaTra Server, the address of the
