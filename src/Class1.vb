@@ -14,17 +14,17 @@ Namespace Global.Harold
         Dim bl_running As Boolean = False
 
         ''' <summary>
-        ''' Prepares the meter: takes the network interfaces present now, so that RRUNN counts on
+        ''' Prepares the meter: takes the network interfaces present now, so that Run counts on
         ''' the current ones after an IP change.
         ''' </summary>
-        Public Sub MMainForm_Load()
+        Public Sub LoadInterfaces()
             myInterfaces = NetworkInterface.GetAllNetworkInterfaces()
         End Sub
 
         ''' <summary>
         ''' Starts counting from the interfaces' present totals.
         ''' </summary>
-        Public Sub RRUNN()
+        Public Sub Run()
             lngStartBytes = ReceivedBytes()
             bl_running = True
         End Sub
@@ -34,7 +34,7 @@ Namespace Global.Harold
         ''' </summary>
         Public Sub shutdownconnection()
             If bl_running Then
-                lngCounted = getttotalBytes()
+                lngCounted = getTotalBytes()
                 bl_running = False
             End If
         End Sub
@@ -44,7 +44,7 @@ Namespace Global.Harold
             lngStartBytes = ReceivedBytes()
         End Sub
 
-        Public Function getttotalBytes() As Long
+        Public Function getTotalBytes() As Long
             If bl_running Then
                 Return lngCounted + ReceivedBytes() - lngStartBytes
             End If

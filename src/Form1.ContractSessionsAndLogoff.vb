@@ -172,8 +172,8 @@ Partial Public Class Form1
                     prepaidUploadusedtimeRoutine()
                     If myminutecounter > 6 Then 'CHANGE IP DOWN THIS WAY-->PUT SERVER IP FIRST B4 uploadinng time
                         myPacketListenerClass.shutdownconnection()
-                        myPacketListenerClass.MMainForm_Load()
-                        myPacketListenerClass.RRUNN()
+                        myPacketListenerClass.LoadInterfaces()
+                        myPacketListenerClass.Run()
                         myminutecounter = 0
                     End If
                 Catch
@@ -183,8 +183,8 @@ Partial Public Class Form1
                     DebtorUploadusedtimeRoutine()
                     If myminutecounter > 6 Then 'CHANGE IP DOWN THIS WAY-->PUT SERVER IP FIRST B4 uploadinng time
                         myPacketListenerClass.shutdownconnection()
-                        myPacketListenerClass.MMainForm_Load()
-                        myPacketListenerClass.RRUNN()
+                        myPacketListenerClass.LoadInterfaces()
+                        myPacketListenerClass.Run()
                         myminutecounter = 0
                     End If
                 Catch
@@ -194,8 +194,8 @@ Partial Public Class Form1
                     ContractUploadusedtimeRoutine()
                     If myminutecounter > 6 Then 'CHANGE IP DOWN THIS WAY-->PUT SERVER IP FIRST B4 uploadinng time
                         myPacketListenerClass.shutdownconnection()
-                        myPacketListenerClass.MMainForm_Load()
-                        myPacketListenerClass.RRUNN()
+                        myPacketListenerClass.LoadInterfaces()
+                        myPacketListenerClass.Run()
                         myminutecounter = 0
                     End If
                 Catch
@@ -219,7 +219,7 @@ Partial Public Class Form1
             stream40 = client40.GetStream()
             writer40 = New BinaryWriter(stream40)
 
-            Str40 = (Trim(txtTop.Text) & "," & System.Windows.Forms.SystemInformation.ComputerName & "," & newtime + 0 & "," & DinheritedUpMBfromPrevSession + 0 & "," & myPacketListenerClass.getttotalBytes() + DinheritedDownMBfromPrevSession & "," & INTinheritedBlackprintfromPrevSession + int_BWpages & "," & INTinheritedColorprintfromPrevSession + int_Colourpages & "," & strLimitMB & "," & newMB & "," & Dusedtimecounter)
+            Str40 = (Trim(txtTop.Text) & "," & System.Windows.Forms.SystemInformation.ComputerName & "," & newtime + 0 & "," & DinheritedUpMBfromPrevSession + 0 & "," & myPacketListenerClass.getTotalBytes() + DinheritedDownMBfromPrevSession & "," & INTinheritedBlackprintfromPrevSession + int_BWpages & "," & INTinheritedColorprintfromPrevSession + int_Colourpages & "," & strLimitMB & "," & newMB & "," & Dusedtimecounter)
             Str40 = Str40 & "04dzin"
             writer40.Write(Str40)
             writer40.Close()

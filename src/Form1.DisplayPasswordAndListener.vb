@@ -13,9 +13,9 @@ Partial Public Class Form1
             Dusedtimecounter = dblInheritedTimeUsed + DateDiff("s", sstarttime, Now)
 
             If int_limitbandwidth = 1 Then
-                newMB = dblInheritedMBLimit - myPacketListenerClass.getttotalBytes()
+                newMB = dblInheritedMBLimit - myPacketListenerClass.getTotalBytes()
             ElseIf int_limitbandwidth = 0 Then
-                newMB = myPacketListenerClass.getttotalBytes()
+                newMB = myPacketListenerClass.getTotalBytes()
             End If
 
             If newMB < 0 Then
@@ -84,9 +84,9 @@ Partial Public Class Form1
             g_newtime = newtime
 
             If int_limitbandwidth = 1 Then
-                newMB = DsessionMBUpdate - myPacketListenerClass.getttotalBytes()
+                newMB = DsessionMBUpdate - myPacketListenerClass.getTotalBytes()
             ElseIf int_limitbandwidth = 0 Then
-                newMB = myPacketListenerClass.getttotalBytes()
+                newMB = myPacketListenerClass.getTotalBytes()
             End If
 
             If newMB < 0 Then

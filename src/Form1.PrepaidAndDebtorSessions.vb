@@ -345,7 +345,7 @@ Partial Public Class Form1
             INTinheritedColorprintfromPrevSession = strColorprint
             INTinheritedBlackprintfromPrevSession = strBlackprint
 
-            Datagram = Trim(txtTop.Text) & "," & SystemInformation.ComputerName & "," & newtime & "," & 0 + DinheritedUpMBfromPrevSession & "," & (myPacketListenerClass.getttotalBytes() + DinheritedDownMBfromPrevSession) & "," & (INTinheritedBlackprintfromPrevSession + int_BWpages) & "," & (INTinheritedColorprintfromPrevSession + int_Colourpages) & "," & strLimitMB & "," & newMB & "," & Dusedtimecounter
+            Datagram = Trim(txtTop.Text) & "," & SystemInformation.ComputerName & "," & newtime & "," & 0 + DinheritedUpMBfromPrevSession & "," & (myPacketListenerClass.getTotalBytes() + DinheritedDownMBfromPrevSession) & "," & (INTinheritedBlackprintfromPrevSession + int_BWpages) & "," & (INTinheritedColorprintfromPrevSession + int_Colourpages) & "," & strLimitMB & "," & newMB & "," & Dusedtimecounter
             Datagram = Datagram & "02dzin"
 
             ckSwriter.Write(Datagram)

@@ -197,8 +197,8 @@ Partial Public Class Form1
             myPacketListenerClass.resetTotalbytes()
             lbladvert.Text = ""
             myPacketListenerClass.shutdownconnection()
-            myPacketListenerClass.MMainForm_Load()
-            myPacketListenerClass.RRUNN()
+            myPacketListenerClass.LoadInterfaces()
+            myPacketListenerClass.Run()
             bl_warnaboutMB = True
 
 
@@ -684,12 +684,12 @@ Partial Public Class Form1
             ' black, 3 turns it red and refreshes the label, and 4 goes back to 1 without changing
             ' colour. So red and black each last two ticks.
             If INT_Colorcount > 2 And INT_Colorcount < 4 Then
-                If myPacketListenerClass.getttotalBytes > 1000000 Then
+                If myPacketListenerClass.getTotalBytes > 1000000 Then
 
                     ' Bytes are shown as decimal megabytes with one decimal, e.g. 2500000 gives "
                     ' (2.5MB) " before the PC name. At 1000000 bytes or less only the name is
                     ' shown.
-                    txtPCNAME.Text = " (" & Format(myPacketListenerClass.getttotalBytes / 1000000, "#0.0") & "MB) " & System.Windows.Forms.SystemInformation.ComputerName
+                    txtPCNAME.Text = " (" & Format(myPacketListenerClass.getTotalBytes / 1000000, "#0.0") & "MB) " & System.Windows.Forms.SystemInformation.ComputerName
                 Else
                     txtPCNAME.Text = System.Windows.Forms.SystemInformation.ComputerName
                 End If

@@ -19,20 +19,20 @@ Public Class BandwidthMeterTests
     <Fact>
     Public Sub CountsBytesReceivedSinceTheResetAndKeepsThemAcrossARestart()
         Dim meter As New Harold.Class1
-        meter.MMainForm_Load()
-        meter.RRUNN()
+        meter.LoadInterfaces()
+        meter.Run()
         ReceiveOverLoopback(300000)
         meter.resetTotalbytes()
-        Assert.True(meter.getttotalBytes() < 300000)
+        Assert.True(meter.getTotalBytes() < 300000)
         ReceiveOverLoopback(300000)
-        Dim counted As Long = meter.getttotalBytes()
+        Dim counted As Long = meter.getTotalBytes()
         Assert.True(counted >= 300000, counted.ToString())
         meter.shutdownconnection()
         ReceiveOverLoopback(300000)
-        Assert.Equal(counted, meter.getttotalBytes())
-        meter.MMainForm_Load()
-        meter.RRUNN()
+        Assert.Equal(counted, meter.getTotalBytes())
+        meter.LoadInterfaces()
+        meter.Run()
         ReceiveOverLoopback(300000)
-        Assert.True(meter.getttotalBytes() >= counted + 300000)
+        Assert.True(meter.getTotalBytes() >= counted + 300000)
     End Sub
 End Class
