@@ -7,10 +7,10 @@ Partial Public Class Form1
     Public Sub PrepaidDisplayRoutine()
         Try
             Application.DoEvents()
-            newtime = DsessiontimeUpdate - DateDiff("s", sstarttime, Now)
+            newtime = DsessiontimeUpdate - DateDiff("s", starttime, Now)
             g_newtime = newtime
 
-            Dusedtimecounter = dblInheritedTimeUsed + DateDiff("s", sstarttime, Now)
+            Dusedtimecounter = dblInheritedTimeUsed + DateDiff("s", starttime, Now)
 
             If int_limitbandwidth = 1 Then
                 newMB = dblInheritedMBLimit - myPacketListenerClass.getTotalBytes()
@@ -21,10 +21,10 @@ Partial Public Class Form1
             If newMB < 0 Then
                 newMB = 0
             End If
-            hhours = Fix(newtime / 3600)
-            mminutes = Fix((newtime - hhours * 3600) / 60)
-            sseconds = newtime - hhours * 3600 - mminutes * 60
-            hhmmssformat = Format(hhours, "00") + ":" + Format(mminutes, "00") + " " + Format(sseconds, "00")
+            hours = Fix(newtime / 3600)
+            minutes = Fix((newtime - hours * 3600) / 60)
+            seconds = newtime - hours * 3600 - minutes * 60
+            hhmmssformat = Format(hours, "00") + ":" + Format(minutes, "00") + " " + Format(seconds, "00")
             If bl_logoff = True Then
                 LogoffPrepaid()
                 Returntologinscreen()
@@ -37,7 +37,7 @@ Partial Public Class Form1
                 Me.lblfeedback.Text = ""
                 TimerUploadusedTime.Enabled = False
             End If
-            If DateDiff("s", sstarttime, Now) = 10 Then
+            If DateDiff("s", starttime, Now) = 10 Then
                 TimerUploadusedTime.Enabled = True
             End If
 
@@ -80,7 +80,7 @@ Partial Public Class Form1
     Public Sub ContractDisplayRoutine()
         Try
             Application.DoEvents()
-            newtime = DsessiontimeUpdate - DateDiff("s", sstarttime, Now)
+            newtime = DsessiontimeUpdate - DateDiff("s", starttime, Now)
             g_newtime = newtime
 
             If int_limitbandwidth = 1 Then
@@ -92,10 +92,10 @@ Partial Public Class Form1
             If newMB < 0 Then
                 newMB = 0
             End If
-            hhours = Fix(newtime / 3600)
-            mminutes = Fix((newtime - hhours * 3600) / 60)
-            sseconds = newtime - hhours * 3600 - mminutes * 60
-            hhmmssformat = Format(hhours, "00") + ":" + Format(mminutes, "00") + " " + Format(sseconds, "00")
+            hours = Fix(newtime / 3600)
+            minutes = Fix((newtime - hours * 3600) / 60)
+            seconds = newtime - hours * 3600 - minutes * 60
+            hhmmssformat = Format(hours, "00") + ":" + Format(minutes, "00") + " " + Format(seconds, "00")
             If bl_logoff = True Then
                 LogoffContract()
                 Returntologinscreen()
@@ -108,7 +108,7 @@ Partial Public Class Form1
                 Me.lblfeedback.Text = ""
                 TimerUploadusedTime.Enabled = False
             End If
-            If DateDiff("s", sstarttime, Now) = 10 Then
+            If DateDiff("s", starttime, Now) = 10 Then
                 TimerUploadusedTime.Enabled = True
             End If
 

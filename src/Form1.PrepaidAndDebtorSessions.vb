@@ -219,7 +219,7 @@ Partial Public Class Form1
     Public Sub prepaidDisplayRoutineOld()
         Try
             Application.DoEvents()  ' keep screen on and responsive
-            newtime = DsessiontimeUpdate - DateDiff("s", sstarttime, Now)
+            newtime = DsessiontimeUpdate - DateDiff("s", starttime, Now)
             If bl_logoff = True Then
                 LogoffPrepaid()
                 Returntologinscreen()
@@ -234,15 +234,15 @@ Partial Public Class Form1
                 TimerUploadusedTime.Enabled = False
             End If
 
-            If DateDiff("s", sstarttime, Now) = 10 Then
+            If DateDiff("s", starttime, Now) = 10 Then
                 TimerUploadusedTime.Enabled = True ' only start this upload after 10 seconds have already elapsed from the time the user logged on
             End If
 
-            hhours = Fix(newtime / 3600)
-            mminutes = Fix((newtime - hhours * 3600) / 60)
-            sseconds = (newtime - hhours * 3600 - mminutes * 60)
+            hours = Fix(newtime / 3600)
+            minutes = Fix((newtime - hours * 3600) / 60)
+            seconds = (newtime - hours * 3600 - minutes * 60)
 
-            hhmmssformat = Format(hhours, "00") & ":" & Format(mminutes, "00") & " " & Format(sseconds, "00")
+            hhmmssformat = Format(hours, "00") & ":" & Format(minutes, "00") & " " & Format(seconds, "00")
             If Me.Text <> hhmmssformat Then
                 Me.Text = hhmmssformat & "/pswd:" & Trim(txtTop.Text)
                 If newtime = 300 Then
@@ -279,7 +279,7 @@ Partial Public Class Form1
     Public Sub debtorDisplayRoutine()
         Try
             Application.DoEvents()  ' keep screen on and responsive
-            newtime = DsessiontimeUpdate + DateDiff("s", sstarttime, Now)
+            newtime = DsessiontimeUpdate + DateDiff("s", starttime, Now)
 
             If bl_logoff = True Then
                 logoffDebtor()
@@ -287,15 +287,15 @@ Partial Public Class Form1
                 TimerUploadusedTime.Enabled = False
             End If
 
-            If DateDiff("s", sstarttime, Now) = 10 Then
+            If DateDiff("s", starttime, Now) = 10 Then
                 TimerUploadusedTime.Enabled = True ' only start this upload after 10 seconds have already elapsed from the time the user logged on
             End If
 
-            hhours = Fix(newtime / 3600)
-            mminutes = Fix((newtime - hhours * 3600) / 60)
-            sseconds = (newtime - hhours * 3600 - mminutes * 60)
+            hours = Fix(newtime / 3600)
+            minutes = Fix((newtime - hours * 3600) / 60)
+            seconds = (newtime - hours * 3600 - minutes * 60)
 
-            hhmmssformat = Format(hhours, "00") & ":" & Format(mminutes, "00") & " " & Format(sseconds, "00")
+            hhmmssformat = Format(hours, "00") & ":" & Format(minutes, "00") & " " & Format(seconds, "00")
             If Me.Text <> hhmmssformat Then
                 Me.Text = hhmmssformat & " /Password:" & Trim(txtTop.Text)
             End If

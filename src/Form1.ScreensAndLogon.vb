@@ -267,12 +267,12 @@ Partial Public Class Form1
             newMB = dblInheritedMBLimit
             ' Seconds are split into hours, minutes and seconds, e.g. 3725 gives 1, 2, 5, shown as
             ' "01:02 05". A space, not a colon, separates minutes from seconds.
-            hhours = Fix(newtime / 3600)
-            mminutes = Fix((newtime - (hhours * 3600)) / 60)
-            sseconds = newtime - (hhours * 3600) - (mminutes * 60)
-            hhmmssformat = Format(hhours, "00") & ":" & Format(mminutes, "00") & " " & Format(sseconds, "00")
+            hours = Fix(newtime / 3600)
+            minutes = Fix((newtime - (hours * 3600)) / 60)
+            seconds = newtime - (hours * 3600) - (minutes * 60)
+            hhmmssformat = Format(hours, "00") & ":" & Format(minutes, "00") & " " & Format(seconds, "00")
             Me.Text = hhmmssformat & "/pswd:" & Trim(txtTop.Text)
-            sstarttime = Now
+            starttime = Now
             ' Starting values for this session, taken from the values in effect at logon. The
             ' display timer is enabled only after they are set.
             Dlastnewtime = DsessiontimeUpdate
@@ -309,12 +309,12 @@ Partial Public Class Form1
             Top = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height * 0.7
             newtime = DsessiontimeUpdate
 
-            hhours = Fix(newtime / 3600)
-            mminutes = Fix((newtime - (hhours * 3600)) / 60)
-            sseconds = newtime - (hhours * 3600) - (mminutes * 60)
-            hhmmssformat = Format(hhours, "00") & ":" & Format(mminutes, "00") & " " & Format(sseconds, "00")
+            hours = Fix(newtime / 3600)
+            minutes = Fix((newtime - (hours * 3600)) / 60)
+            seconds = newtime - (hours * 3600) - (minutes * 60)
+            hhmmssformat = Format(hours, "00") & ":" & Format(minutes, "00") & " " & Format(seconds, "00")
             Me.Text = hhmmssformat
-            sstarttime = Now
+            starttime = Now
             Dlastnewtime = DsessiontimeUpdate
 
             TimerForDisplay.Enabled = True
@@ -358,14 +358,14 @@ Partial Public Class Form1
             Top = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height * 0.7
             newtime = DsessiontimeUpdate
             newMB = DsessionMBUpdate
-            hhours = Fix(newtime / 3600)
-            mminutes = Fix((newtime - (hhours * 3600)) / 60)
-            sseconds = newtime - (hhours * 3600) - (mminutes * 60)
-            hhmmssformat = Format(hhours, "00") & ":" & Format(mminutes, "00") & " " & Format(sseconds, "00")
+            hours = Fix(newtime / 3600)
+            minutes = Fix((newtime - (hours * 3600)) / 60)
+            seconds = newtime - (hours * 3600) - (minutes * 60)
+            hhmmssformat = Format(hours, "00") & ":" & Format(minutes, "00") & " " & Format(seconds, "00")
             ' The title shows the remaining time followed directly by the username, with no
             ' separator.
             Me.Text = hhmmssformat & g_username
-            sstarttime = Now
+            starttime = Now
             Dlastnewtime = DsessiontimeUpdate
             DlastnewMB = DsessionMBUpdate
             DTimetosave = 0

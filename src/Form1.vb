@@ -27,9 +27,9 @@ Partial Public Class Form1
 
     Dim bl_StartClient, bl_StartClientDebtor, bl_StartClientContract As Boolean
 
-    Public newtime, hhours, mminutes, sseconds As Double
+    Public newtime, hours, minutes, seconds As Double
     Public hhmmssformat As String
-    Public sstarttime As Date
+    Public starttime As Date
 
     Public Dlastnewtime As Double
     Public DTimetosave As Double
