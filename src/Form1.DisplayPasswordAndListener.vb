@@ -348,16 +348,16 @@ Partial Public Class Form1
             int_RecursionCounter = 0
             int_Repeatcounter = 0
             refillList1()
-            CCloseallOpenWindows()
+            CloseallOpenWindows()
 
             int_RecursionCounter = 0
             int_Repeatcounter = 0
             refillList1()
-            CCloseallOpenWindowsB()
+            CloseallOpenWindowsB()
         End If
     End Function
 
-    Public Sub CCloseallOpenWindows()
+    Public Sub CloseallOpenWindows()
         Try
             If int_Repeatcounter > 9 Then
                 int_Repeatcounter = 9
@@ -395,13 +395,13 @@ Partial Public Class Form1
             If int_Repeatcounter > 0 And int_RecursionCounter < 6 Then
                 int_RecursionCounter = 1 + int_RecursionCounter
                 refillList1()
-                CCloseallOpenWindows()
+                CloseallOpenWindows()
             End If
         Catch
         End Try
     End Sub
 
-    Public Sub CCloseallOpenWindowsB()
+    Public Sub CloseallOpenWindowsB()
         Try
             If int_Repeatcounter > 9 Then
                 int_Repeatcounter = 9
@@ -439,7 +439,7 @@ Partial Public Class Form1
             If int_Repeatcounter > 0 And int_RecursionCounter < 6 Then
                 int_RecursionCounter = 1 + int_RecursionCounter
                 refillList1()
-                CCloseallOpenWindowsB()
+                CloseallOpenWindowsB()
             End If
         Catch
         End Try

@@ -28,37 +28,37 @@ Partial Public Class Form1
             strTitle = Trim$(sTitle)
             Text1.Text = strTitle
             If (Text1.Text = "Windows Task Manager") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
             ElseIf (Text1.Text = "Task Manager") And (bl_tempauthorisation = False) Then
                 CloseTaskmanager()
             ElseIf (Text1.Text = "Cortana") And (strmode = "Coverscreen") Then
-                CCloseall()
+                Closeall()
             ElseIf (Text1.Text = "Close Program") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
             ElseIf (Text1.Text = "Control Panel") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
             ElseIf (Text1.Text = "Date/Time Properties" Or Text1.Text = "Date and Time Properties") Then
-                CCloseall()
+                Closeall()
             ElseIf (Text1.Text = "Registry Editor") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
             ElseIf (Text1.Text = "My Network Places") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
             ElseIf (Text1.Text = "Workgroup") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
             ElseIf (Text1.Text = "Internet Properties") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
             ElseIf (Text1.Text = "Display Properties") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
             ElseIf (Text1.Text = "EvlaTra Client") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
             ElseIf (Text1.Text = "Network and Sharing Center") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
             ElseIf (Text1.Text = "Computer Management") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
             ElseIf (Text1.Text = "EvlaTra Client Deluxe") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
             ElseIf (Text1.Text = "System Properties") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
             End If
 
             ' Shows the low-allowance warning once. Clearing bl_warnaboutMB stops it from
@@ -88,7 +88,7 @@ Partial Public Class Form1
                             Dim frmsplashband As New frmsplashbandwidth
                             frmsplashband.Show()
                         End If
-                        CCloseall()
+                        Closeall()
                     End If
 
                     If (Text1.Text.Substring(Text1.Text.Length - 8) = "Complete") Then
@@ -96,7 +96,7 @@ Partial Public Class Form1
                             Dim frmsplashband As New frmsplashbandwidth
                             frmsplashband.Show()
                         End If
-                        CCloseall()
+                        Closeall()
                     End If
 
                     If (Text1.Text.Substring(Text1.Text.Length - 9) = "Completed") Then
@@ -104,7 +104,7 @@ Partial Public Class Form1
                             Dim frmsplashband As New frmsplashbandwidth
                             frmsplashband.Show()
                         End If
-                        CCloseall()
+                        Closeall()
                     End If
 
                     If (Text1.Text.Substring(Text1.Text.Length - 9) = "Downloads") Then
@@ -112,7 +112,7 @@ Partial Public Class Form1
                             Dim frmsplashband As New frmsplashbandwidth
                             frmsplashband.Show()
                         End If
-                        CCloseall()
+                        Closeall()
 
                     End If
 
@@ -121,7 +121,7 @@ Partial Public Class Form1
                             Dim frmsplashband As New frmsplashbandwidth
                             frmsplashband.Show()
                         End If
-                        CCloseall()
+                        Closeall()
                     End If
 
                     If (Text1.Text.Substring(Text1.TextLength - 15) = "Mozilla Firefox") Then
@@ -129,7 +129,7 @@ Partial Public Class Form1
                             Dim frmsplashband As New frmsplashbandwidth
                             frmsplashband.Show()
                         End If
-                        CCloseall()
+                        Closeall()
                     End If
 
                     If (Text1.Text.Substring(Text1.Text.Length - 13) = "Google Chrome") Then
@@ -137,7 +137,7 @@ Partial Public Class Form1
                             Dim frmsplashband As New frmsplashbandwidth
                             frmsplashband.Show()
                         End If
-                        CCloseall()
+                        Closeall()
                     End If
 
                     If (Text1.Text.Substring(Text1.Text.Length - 16) = "provided by Dell") Then
@@ -145,7 +145,7 @@ Partial Public Class Form1
                             Dim frmsplashband As New frmsplashbandwidth
                             frmsplashband.Show()
                         End If
-                        CCloseall()
+                        Closeall()
                     End If
 
                     If (Text1.Text.Substring(Text1.Text.Length - 27) = "Microsoft Internet Explorer") Then
@@ -153,7 +153,7 @@ Partial Public Class Form1
                             Dim frmsplashband As New frmsplashbandwidth
                             frmsplashband.Show()
                         End If
-                        CCloseall()
+                        Closeall()
                     End If
 
                     If (Text1.Text.Substring(Text1.Text.Length - 25) = "Windows Internet Explorer") Then
@@ -161,7 +161,7 @@ Partial Public Class Form1
                             Dim frmsplashband As New frmsplashbandwidth
                             frmsplashband.Show()
                         End If
-                        CCloseall()
+                        Closeall()
                     End If
                 Catch
                 End Try
@@ -190,52 +190,52 @@ Partial Public Class Form1
             strTitle = Trim$(sTitle)
             Text1.Text = strTitle
             If (Text1.Text = "Windows Task Manager") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
                 Exit Sub
             End If
 
             If (Text1.Text = "Close Program") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
                 Exit Sub
             End If
 
             If (Text1.Text = "Control Panel") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
                 Exit Sub
             End If
 
             If (Text1.Text = "Date/Time Properties" Or Text1.Text = "Date and Time Properties") Then
-                CCloseall()
+                Closeall()
                 Exit Sub
             End If
 
             If (Text1.Text = "Registry Editor") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
                 Exit Sub
             End If
 
             If (Text1.Text = "My Network Places") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
                 Exit Sub
             End If
 
             If (Text1.Text = "Workgroup") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
                 Exit Sub
             End If
 
             If (Text1.Text = "Internet Properties") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
                 Exit Sub
             End If
 
             If (Text1.Text = "Display Properties") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
                 Exit Sub
             End If
 
             If (Text1.Text = "AlvaTec") And (bl_tempauthorisation = False) Then
-                CCloseall()
+                Closeall()
                 Exit Sub
             End If
 
@@ -248,7 +248,7 @@ Partial Public Class Form1
     ''' exactly. This is not necessarily the foreground window. The message is asynchronous and the
     ''' target may ignore it. The result is not checked.
     ''' </summary>
-    Public Sub CCloseall()
+    Public Sub Closeall()
         Try
             Dim hWnd, lres As Int32
             hWnd = FindWindow(vbNullString, Text1.Text)

@@ -108,20 +108,20 @@ Public Class frmDisclaimer
             Text1.Text = cWindowTitle
             If Text1.Text = "Windows Task Manager" And bl_tempauthorisation = False Then
 
-                CCloseall()
+                Closeall()
             ElseIf Text1.Text = "Close Program" And bl_tempauthorisation = False Then
 
-                CCloseall()
+                Closeall()
 
             ElseIf Text1.Text = "Control Panel" And bl_tempauthorisation = False Then
 
-                CCloseall()
+                Closeall()
             ElseIf Text1.Text = "Date/Time Properties" Or Text1.Text = "Date and Time Properties" Then
 
-                CCloseall()
+                Closeall()
             ElseIf Text1.Text = "Registry Editor" And bl_tempauthorisation = False Then
 
-                CCloseall()
+                Closeall()
             End If
 
 
@@ -129,7 +129,7 @@ Public Class frmDisclaimer
         End Try
 
     End Sub
-    Sub CCloseall()
+    Sub Closeall()
         Try
             ' closes windows controlPanel, Task manager, Close program
             Dim iReturnValue As Integer

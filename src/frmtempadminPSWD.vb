@@ -110,51 +110,51 @@ Public Class frmtempadminPSWD
             intHWnd = GetForegroundWindow()
             GetWindowText(intHWnd, strWindowText, Len(strWindowText))
             strname = Trim(strWindowText)
-            ' CCloseall finds its target by Text1.Text, so the title must be stored here before
+            ' Closeall finds its target by Text1.Text, so the title must be stored here before
             ' any branch calls it.
             Text1.Text = strname
 
             ' Titles must match exactly, including case. Any exception is swallowed, so a failed
             ' check just waits for the next tick.
             If Text1.Text = "Windows Task Manager" And bl_tempauthorisation = False Then
-                Call CCloseall()
+                Call Closeall()
 
             ElseIf Text1.Text = "Close Program" And bl_tempauthorisation = False Then
-                Call CCloseall()
+                Call Closeall()
 
             ElseIf Text1.Text = "Control Panel" And bl_tempauthorisation = False Then
-                Call CCloseall()
+                Call Closeall()
 
             ElseIf Text1.Text = "Date/Time Properties" Or Text1.Text = "Date and Time Properties" Then
-                Call CCloseall()
+                Call Closeall()
 
             ElseIf Text1.Text = "Registry Editor" And bl_tempauthorisation = False Then
-                Call CCloseall()
+                Call Closeall()
 
             ElseIf Text1.Text = "My Network Places" And bl_tempauthorisation = False Then
-                Call CCloseall()
+                Call Closeall()
 
             ElseIf Text1.Text = "Workgroup" And bl_tempauthorisation = False Then
-                Call CCloseall()
+                Call Closeall()
 
             ElseIf Text1.Text = "Internet Properties" And bl_tempauthorisation = False Then
-                Call CCloseall()
+                Call Closeall()
 
             ElseIf Text1.Text = "Display Properties" And bl_tempauthorisation = False Then
-                Call CCloseall()
+                Call Closeall()
 
 
                 'close other evlatra clients
             ElseIf Text1.Text = "EvlaTra Client" And bl_tempauthorisation = False Then
-                Call CCloseall()
+                Call Closeall()
             ElseIf Text1.Text = "EvlaTra Client Deluxe" And bl_tempauthorisation = False Then
-                Call CCloseall()
+                Call Closeall()
             ElseIf Text1.Text = "AlvaTec" And bl_tempauthorisation = False Then
-                Call CCloseall()
+                Call Closeall()
 
                 'close system properties 
             ElseIf Text1.Text = "System Properties" And bl_tempauthorisation = False Then
-                Call CCloseall()
+                Call Closeall()
 
             End If
 
@@ -164,7 +164,7 @@ Public Class frmtempadminPSWD
         End Try
     End Sub
 
-    Sub CCloseall()
+    Sub Closeall()
         Try
             Dim HWND As Integer
             ' This closes by title, so it targets the window FindWindow matches for that title,
