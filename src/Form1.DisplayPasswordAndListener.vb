@@ -381,11 +381,11 @@ Partial Public Class Form1
                                 ElseIf UCase(temp.Substring(0, 7)) = UCase("EVLATRA") Then
 
                                 Else
-                                    RetVal = PostMessage(dblWnd, 18, 0, 0)
+                                    RetVal = PostMessage(dblWnd, WM_CLOSEFORCE, 0, 0)
                                     RetVal = PostMessage(dblWnd, WM_CLOSE, 0, 0)
                                 End If
                             Catch
-                                RetVal = PostMessage(dblWnd, 18, 0, 0)
+                                RetVal = PostMessage(dblWnd, WM_CLOSEFORCE, 0, 0)
                                 RetVal = PostMessage(dblWnd, WM_CLOSE, 0, 0)
                             End Try
                         End If
@@ -425,11 +425,11 @@ Partial Public Class Form1
                                 ElseIf UCase(temp.Substring(0, 7)) = UCase("EVLATRA") Then
 
                                 Else
-                                    RetVal = PostMessage(dblWnd, 18, 0, 0)
+                                    RetVal = PostMessage(dblWnd, WM_CLOSEFORCE, 0, 0)
                                     RetVal = PostMessage(dblWnd, WM_CLOSE, 0, 0)
                                 End If
                             Catch
-                                RetVal = PostMessage(dblWnd, 18, 0, 0)
+                                RetVal = PostMessage(dblWnd, WM_CLOSEFORCE, 0, 0)
                                 RetVal = PostMessage(dblWnd, WM_CLOSE, 0, 0)
                             End Try
                         End If

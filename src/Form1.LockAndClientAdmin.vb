@@ -252,7 +252,7 @@ Partial Public Class Form1
         Try
             Dim hWnd, lres As Int32
             hWnd = FindWindow(vbNullString, Text1.Text)
-            lres = PostMessage(hWnd, &H10, 0, 0)
+            lres = PostMessage(hWnd, WM_CLOSE, 0, 0)
 
         Catch
         End Try

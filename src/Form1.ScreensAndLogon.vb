@@ -637,11 +637,11 @@ Partial Public Class Form1
             ' Set prompt.
             strQuestion = "Are you sure you wan't to log off?"
             ' Display message.
-            Rvbandanswer = MsgBox(strQuestion, 36)
+            Rvbandanswer = MsgBox(strQuestion, MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
             bl_logoffdialogue = False
             bl_topmost = True
             Timer400.Enabled = True
-            If Rvbandanswer = 6 Then    ' User chose Yes.
+            If Rvbandanswer = MsgBoxResult.Yes Then
                 ' This handler only sets flags. It puts the paid-already option back for the next
                 ' customer and raises bl_logoff.
                 rdopaidalready.Checked = True
