@@ -102,7 +102,7 @@ Public Class ClsGen
         Dim objManClass As Management.ManagementClass            'WMI class
         Dim objWMIClass As Management.ManagementObject            'WMI Object
 
-        Dim objBaseArguments As Management.ManagementBaseObject, objOutParams As Management.ManagementBaseObject
+        Dim objBaseArguments As Management.ManagementBaseObject
 
         objManClass = New Management.ManagementClass("Win32_OperatingSystem")
 
@@ -114,7 +114,7 @@ Public Class ClsGen
 
         For Each objWMIClass In objManClass.GetInstances
 
-            objOutParams = objWMIClass.InvokeMethod("Win32Shutdown", objBaseArguments, Nothing)
+            objWMIClass.InvokeMethod("Win32Shutdown", objBaseArguments, Nothing)
         Next
 
         End

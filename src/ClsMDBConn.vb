@@ -9,7 +9,6 @@ Imports System.Drawing.Bitmap
 Public Class ClsMDBConn
     Public Function Logintempadmin(ByVal str_Pswd As String) As Boolean
         Dim MydataTable As New DataTable
-        Dim myrandomobj As New Random()
         Try
             Dim sqltext As String
             sqltext = "Select Pswd from tblClientSettings where ID = 1"
@@ -56,7 +55,6 @@ Public Class ClsMDBConn
     ''' </summary>
     Public Function getClientData() As Array
         Dim MydataTable As New DataTable
-        Dim myrandomobj As New Random()
         Dim ResultArr(7) As String
         Try
             Dim sqltext As String

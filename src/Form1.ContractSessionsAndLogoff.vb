@@ -10,7 +10,6 @@ Partial Public Class Form1
 
     Public Sub ContractUploadusedtimeRoutine()
         '-----Upload used Time to Server
-        Dim bl As Boolean
         Dim client2 As TcpClient = New TcpClient
         Try
             client2.Connect(str_ipno, int_potNo)
@@ -55,7 +54,7 @@ Partial Public Class Form1
                             bl_warnaboutMB = True
                         End If
                         DsessionMBUpdate = (CDbl(str2)) + DsessionMBUpdate
-                        bl = ContractMakeAddtimeZero()
+                        ContractMakeAddtimeZero()
                         Exit Do
                     ElseIf UCase(str2) = UCase("LLogoff,LLogoff") Then
                         bl_logoff = True

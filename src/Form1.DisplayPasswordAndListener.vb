@@ -364,7 +364,6 @@ Partial Public Class Form1
             End If
             int_Repeatcounter = int_Repeatcounter - 1
 
-            Dim RetVal As Integer
             Dim i As Integer
             Dim n_Elements As Integer = myarray.Length
             If n_Elements > 0 Then
@@ -375,18 +374,18 @@ Partial Public Class Form1
                         If temp <> "Start" Or temp = "Windows Sidebar" Or temp = "Slide Show" Or temp = "Feed Healines" Or temp = "Clock" Or temp = "AppBar Bullet" Then
                             Try
                                 If UCase(temp.Substring(0, 5)) = UCase("Yahoo") Then
-                                    RetVal = PostMessage(dblWnd, WM_CLOSE, 0, 0)
+                                    PostMessage(dblWnd, WM_CLOSE, 0, 0)
                                 ElseIf UCase(temp.Substring(0, 5)) = UCase("Adobe") Then
-                                    RetVal = PostMessage(dblWnd, WM_CLOSE, 0, 0)
+                                    PostMessage(dblWnd, WM_CLOSE, 0, 0)
                                 ElseIf UCase(temp.Substring(0, 7)) = UCase("EVLATRA") Then
 
                                 Else
-                                    RetVal = PostMessage(dblWnd, WM_CLOSEFORCE, 0, 0)
-                                    RetVal = PostMessage(dblWnd, WM_CLOSE, 0, 0)
+                                    PostMessage(dblWnd, WM_CLOSEFORCE, 0, 0)
+                                    PostMessage(dblWnd, WM_CLOSE, 0, 0)
                                 End If
                             Catch
-                                RetVal = PostMessage(dblWnd, WM_CLOSEFORCE, 0, 0)
-                                RetVal = PostMessage(dblWnd, WM_CLOSE, 0, 0)
+                                PostMessage(dblWnd, WM_CLOSEFORCE, 0, 0)
+                                PostMessage(dblWnd, WM_CLOSE, 0, 0)
                             End Try
                         End If
                     End If
@@ -408,7 +407,6 @@ Partial Public Class Form1
             End If
             int_Repeatcounter = int_Repeatcounter - 1
 
-            Dim RetVal As Integer
             Dim i As Integer
             Dim n_Elements As Integer = myarray.Length
             If n_Elements > 0 Then
@@ -419,18 +417,18 @@ Partial Public Class Form1
                         If dblWnd <> int_ScreensaverWindowHandle Then
                             Try
                                 If UCase(temp.Substring(0, 5)) = UCase("Yahoo") Then
-                                    RetVal = PostMessage(dblWnd, WM_CLOSE, 0, 0)
+                                    PostMessage(dblWnd, WM_CLOSE, 0, 0)
                                 ElseIf UCase(temp.Substring(0, 5)) = UCase("Adobe") Then
-                                    RetVal = PostMessage(dblWnd, WM_CLOSE, 0, 0)
+                                    PostMessage(dblWnd, WM_CLOSE, 0, 0)
                                 ElseIf UCase(temp.Substring(0, 7)) = UCase("EVLATRA") Then
 
                                 Else
-                                    RetVal = PostMessage(dblWnd, WM_CLOSEFORCE, 0, 0)
-                                    RetVal = PostMessage(dblWnd, WM_CLOSE, 0, 0)
+                                    PostMessage(dblWnd, WM_CLOSEFORCE, 0, 0)
+                                    PostMessage(dblWnd, WM_CLOSE, 0, 0)
                                 End If
                             Catch
-                                RetVal = PostMessage(dblWnd, WM_CLOSEFORCE, 0, 0)
-                                RetVal = PostMessage(dblWnd, WM_CLOSE, 0, 0)
+                                PostMessage(dblWnd, WM_CLOSEFORCE, 0, 0)
+                                PostMessage(dblWnd, WM_CLOSE, 0, 0)
                             End Try
                         End If
                     End If
@@ -514,7 +512,6 @@ Partial Public Class Form1
         Dim NetworkStream As NetworkStream
         Dim myBinaryReader As BinaryReader
         Dim myBinaryWriter As BinaryWriter
-        Dim bl_result As Boolean = False
         Dim n_Elements As Integer
         Dim odd As Boolean = False
         Do
@@ -566,7 +563,7 @@ Partial Public Class Form1
                                 Exit While
                             ElseIf byte5 = 4 Then
                                 'request for admin password change
-                                bl_result = [myclass].ChangeClientOverridePSWD(myBC)
+                                [myclass].ChangeClientOverridePSWD(myBC)
 
                             End If
                         End SyncLock

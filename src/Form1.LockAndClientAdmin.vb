@@ -20,11 +20,10 @@ Partial Public Class Form1
             Dim strTitle As String
             ' Lets pending UI messages run before the foreground window is sampled.
             System.Windows.Forms.Application.DoEvents()
-            Dim lLen As Int32
             Dim sTitle As String
             sTitle = Space(255)
             lWindowHWnd = GetForegroundWindow()
-            lLen = GetWindowText(lWindowHWnd, sTitle, Len(sTitle))
+            GetWindowText(lWindowHWnd, sTitle, Len(sTitle))
             strTitle = Trim$(sTitle)
             Text1.Text = strTitle
             If (Text1.Text = "Windows Task Manager") And (bl_tempauthorisation = False) Then
@@ -182,11 +181,10 @@ Partial Public Class Form1
             Dim strTitle As String
             System.Windows.Forms.Application.DoEvents()
             Dim lWindowHWnd As Int32
-            Dim lLen As Int32
             Dim sTitle As String
             sTitle = Space(255)
             lWindowHWnd = GetForegroundWindow()
-            lLen = GetWindowText(lWindowHWnd, sTitle, Len(sTitle))
+            GetWindowText(lWindowHWnd, sTitle, Len(sTitle))
             strTitle = Trim$(sTitle)
             Text1.Text = strTitle
             If (Text1.Text = "Windows Task Manager") And (bl_tempauthorisation = False) Then
@@ -250,9 +248,9 @@ Partial Public Class Form1
     ''' </summary>
     Public Sub Closeall()
         Try
-            Dim hWnd, lres As Int32
+            Dim hWnd As Int32
             hWnd = FindWindow(vbNullString, Text1.Text)
-            lres = PostMessage(hWnd, WM_CLOSE, 0, 0)
+            PostMessage(hWnd, WM_CLOSE, 0, 0)
 
         Catch
         End Try
@@ -425,8 +423,6 @@ ByVal [Value] As Object) As Boolean
     Public Sub Returntologinscreen()
         Try
             Dim formerlynie As String = strmode
-            Dim bl_istempadmin As Boolean
-            bl_istempadmin = (strmode = "Contractor" Or strmode = "Clientadmin")
 
             setMode("Coverscreen")
             SetCoverscreen()
