@@ -17,14 +17,14 @@ Public Class ClsMDBConn
             MydataAdapter = New OleDbDataAdapter(sqltext, MyOleDbConnection1)
             Dim mydataset As New DataSet
             mydataset.Dispose()
-            Dim e As Integer = MydataAdapter.Fill(mydataset)
+            Dim intRows As Integer = MydataAdapter.Fill(mydataset)
             MydataAdapter.Dispose()
 
 
             MydataTable = mydataset.Tables(0)
             ' Fill returns the number of rows loaded, so zero means the settings row is missing
             ' and the check fails.
-            If e > 0 Then
+            If intRows > 0 Then
                 ' UCase on both sides makes the check case-insensitive, so "abc" matches a stored
                 ' "ABC".
                 If UCase(MydataTable.Rows(0)(0)) = UCase(str_Pswd) Then
@@ -64,12 +64,12 @@ Public Class ClsMDBConn
             MydataAdapter = New OleDbDataAdapter(sqltext, MyOleDbConnection1)
             Dim mydataset As New DataSet
             mydataset.Dispose()
-            Dim e As Integer = MydataAdapter.Fill(mydataset)
+            Dim intRows As Integer = MydataAdapter.Fill(mydataset)
             MydataAdapter.Dispose()
 
 
             MydataTable = mydataset.Tables(0)
-            If e > 0 Then
+            If intRows > 0 Then
                 ResultArr(0) = Format(MydataTable.Rows(0)(0), "")
                 ResultArr(1) = CStr(MydataTable.Rows(0)(1))
                 ResultArr(2) = CStr(MydataTable.Rows(0)(2))

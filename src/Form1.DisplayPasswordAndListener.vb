@@ -347,12 +347,12 @@ Partial Public Class Form1
         If int_closeApplications = 1 Then
             int_RecursionCounter = 0
             int_Repeatcounter = 0
-            refillList1()
+            refillWindowList()
             CloseallOpenWindows()
 
             int_RecursionCounter = 0
             int_Repeatcounter = 0
-            refillList1()
+            refillWindowList()
             CloseallOpenWindowsB()
         End If
     End Function
@@ -369,23 +369,23 @@ Partial Public Class Form1
             If n_Elements > 0 Then
                 For i = 1 To n_Elements - 1
                     Dim temp As String = CType((myarray.GetValue(i)), String)
-                    Dim dblWnd As Integer = FindWindow(Nothing, temp)
-                    If dblWnd <> int_ScreensaverWindowHandle And dblWnd <> 0 Then
+                    Dim hWnd As Integer = FindWindow(Nothing, temp)
+                    If hWnd <> int_ScreensaverWindowHandle And hWnd <> 0 Then
                         If temp <> "Start" Or temp = "Windows Sidebar" Or temp = "Slide Show" Or temp = "Feed Healines" Or temp = "Clock" Or temp = "AppBar Bullet" Then
                             Try
                                 If UCase(temp.Substring(0, 5)) = UCase("Yahoo") Then
-                                    PostMessage(dblWnd, WM_CLOSE, 0, 0)
+                                    PostMessage(hWnd, WM_CLOSE, 0, 0)
                                 ElseIf UCase(temp.Substring(0, 5)) = UCase("Adobe") Then
-                                    PostMessage(dblWnd, WM_CLOSE, 0, 0)
+                                    PostMessage(hWnd, WM_CLOSE, 0, 0)
                                 ElseIf UCase(temp.Substring(0, 7)) = UCase("EVLATRA") Then
 
                                 Else
-                                    PostMessage(dblWnd, WM_CLOSEFORCE, 0, 0)
-                                    PostMessage(dblWnd, WM_CLOSE, 0, 0)
+                                    PostMessage(hWnd, WM_CLOSEFORCE, 0, 0)
+                                    PostMessage(hWnd, WM_CLOSE, 0, 0)
                                 End If
                             Catch
-                                PostMessage(dblWnd, WM_CLOSEFORCE, 0, 0)
-                                PostMessage(dblWnd, WM_CLOSE, 0, 0)
+                                PostMessage(hWnd, WM_CLOSEFORCE, 0, 0)
+                                PostMessage(hWnd, WM_CLOSE, 0, 0)
                             End Try
                         End If
                     End If
@@ -393,7 +393,7 @@ Partial Public Class Form1
             End If
             If int_Repeatcounter > 0 And int_RecursionCounter < 6 Then
                 int_RecursionCounter = 1 + int_RecursionCounter
-                refillList1()
+                refillWindowList()
                 CloseallOpenWindows()
             End If
         Catch
@@ -412,23 +412,23 @@ Partial Public Class Form1
             If n_Elements > 0 Then
                 For i = 1 To n_Elements - 1
                     Dim temp As String = CType((myarray.GetValue(i)), String)
-                    Dim dblWnd As Integer = FindWindow(Nothing, temp)
+                    Dim hWnd As Integer = FindWindow(Nothing, temp)
                     If temp <> "Start" Or temp = "Windows Sidebar" Or temp = "Slide Show" Or temp = "Feed Healines" Or temp = "Clock" Or temp = "AppBar Bullet" Then
-                        If dblWnd <> int_ScreensaverWindowHandle Then
+                        If hWnd <> int_ScreensaverWindowHandle Then
                             Try
                                 If UCase(temp.Substring(0, 5)) = UCase("Yahoo") Then
-                                    PostMessage(dblWnd, WM_CLOSE, 0, 0)
+                                    PostMessage(hWnd, WM_CLOSE, 0, 0)
                                 ElseIf UCase(temp.Substring(0, 5)) = UCase("Adobe") Then
-                                    PostMessage(dblWnd, WM_CLOSE, 0, 0)
+                                    PostMessage(hWnd, WM_CLOSE, 0, 0)
                                 ElseIf UCase(temp.Substring(0, 7)) = UCase("EVLATRA") Then
 
                                 Else
-                                    PostMessage(dblWnd, WM_CLOSEFORCE, 0, 0)
-                                    PostMessage(dblWnd, WM_CLOSE, 0, 0)
+                                    PostMessage(hWnd, WM_CLOSEFORCE, 0, 0)
+                                    PostMessage(hWnd, WM_CLOSE, 0, 0)
                                 End If
                             Catch
-                                PostMessage(dblWnd, WM_CLOSEFORCE, 0, 0)
-                                PostMessage(dblWnd, WM_CLOSE, 0, 0)
+                                PostMessage(hWnd, WM_CLOSEFORCE, 0, 0)
+                                PostMessage(hWnd, WM_CLOSE, 0, 0)
                             End Try
                         End If
                     End If
@@ -436,14 +436,14 @@ Partial Public Class Form1
             End If
             If int_Repeatcounter > 0 And int_RecursionCounter < 6 Then
                 int_RecursionCounter = 1 + int_RecursionCounter
-                refillList1()
+                refillWindowList()
                 CloseallOpenWindowsB()
             End If
         Catch
         End Try
     End Sub
 
-    Public Sub refillList1()
+    Public Sub refillWindowList()
         Try
             Dim lname, tempname As String
             Dim hWnd, MyhWnd As Integer
@@ -507,7 +507,7 @@ Partial Public Class Form1
     End Sub
 
     Protected Sub ProcessRequest()
-        Dim [myclass] As New ClsMDBConn
+        Dim mdb As New ClsMDBConn
         Dim listenerSocket As Socket
         Dim NetworkStream As NetworkStream
         Dim myBinaryReader As BinaryReader
@@ -526,7 +526,7 @@ Partial Public Class Form1
                 myBinaryReader = New BinaryReader(NetworkStream)
                 myBinaryWriter = New BinaryWriter(NetworkStream)
                 Dim myBC As String
-                Dim byte1 As String
+                Dim strSuffix As String
 
                 While StopListener = False
                     myBC = myBinaryReader.ReadString()
@@ -534,8 +534,8 @@ Partial Public Class Form1
                         Exit While
                     End If
                     n_Elements = myBC.Length
-                    byte1 = myBC.Substring(n_Elements - 4)
-                    If byte1 = "noah" Then
+                    strSuffix = myBC.Substring(n_Elements - 4)
+                    If strSuffix = "noah" Then
                         odd = True
                     Else
                         odd = False
@@ -543,27 +543,27 @@ Partial Public Class Form1
                     myBC = myBC.Remove(n_Elements - 4, 4)
                     n_Elements = myBC.Length
                     If odd = True And fromServer Then
-                        Dim byte5 As Integer
+                        Dim intRequest As Integer
                         SyncLock Listener
-                            byte5 = myBC.Substring(n_Elements - 2)
+                            intRequest = myBC.Substring(n_Elements - 2)
                             myBC = myBC.Remove(n_Elements - 2, 2)
-                            If byte5 = 1 Then
+                            If intRequest = 1 Then
                                 'request for remote log off
                                 bl_logoffWindows = True
                                 Exit While
 
-                            ElseIf byte5 = 2 Then
+                            ElseIf intRequest = 2 Then
                                 'request for windows shutdown
                                 bl_shutdownWindows = True
                                 Exit While
 
-                            ElseIf byte5 = 3 Then
+                            ElseIf intRequest = 3 Then
                                 'request for remote restart
                                 bl_rebootWindows = True
                                 Exit While
-                            ElseIf byte5 = 4 Then
+                            ElseIf intRequest = 4 Then
                                 'request for admin password change
-                                [myclass].ChangeClientOverridePSWD(myBC)
+                                mdb.ChangeClientOverridePSWD(myBC)
 
                             End If
                         End SyncLock

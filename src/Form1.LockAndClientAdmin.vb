@@ -422,12 +422,12 @@ ByVal [Value] As Object) As Boolean
     ''' </summary>
     Public Sub Returntologinscreen()
         Try
-            Dim formerlynie As String = strmode
+            Dim strFormerMode As String = strmode
 
             setMode("Coverscreen")
             SetCoverscreen()
             rdopaidalready.Checked = True
-            If formerlynie <> "Clientadmin" Then
+            If strFormerMode <> "Clientadmin" Then
                 closeAllWindowsRoutine()
                 SetCoverscreen()
             End If

@@ -632,16 +632,16 @@ Partial Public Class Form1
             ' Marks that the log off question is open. It is cleared as soon as the box returns,
             ' whatever the answer.
             bl_logoffdialogue = True
-            Dim Rvbandanswer As Integer
+            Dim intAnswer As Integer
             Dim strQuestion As String
             ' Set prompt.
             strQuestion = "Are you sure you wan't to log off?"
             ' Display message.
-            Rvbandanswer = MsgBox(strQuestion, MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
+            intAnswer = MsgBox(strQuestion, MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
             bl_logoffdialogue = False
             bl_topmost = True
             Timer400.Enabled = True
-            If Rvbandanswer = MsgBoxResult.Yes Then
+            If intAnswer = MsgBoxResult.Yes Then
                 ' This handler only sets flags. It puts the paid-already option back for the next
                 ' customer and raises bl_logoff.
                 rdopaidalready.Checked = True

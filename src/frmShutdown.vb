@@ -21,7 +21,7 @@ Public Class frmShutdown
         Me.Close()
     End Sub
 
-    Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdoShutDown.CheckedChanged
+    Private Sub rdoShutDown_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdoShutDown.CheckedChanged
 
     End Sub
 End Class
