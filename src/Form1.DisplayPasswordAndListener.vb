@@ -368,7 +368,7 @@ Partial Public Class Form1
             Dim n_Elements As Integer = myarray.Length
             If n_Elements > 0 Then
                 For i = 1 To n_Elements - 1
-                    Dim temp As String = CType((myarray.GetValue(i)), String)
+                    Dim temp As String = myarray(i)
                     Dim hWnd As Integer = FindWindow(Nothing, temp)
                     If hWnd <> int_ScreensaverWindowHandle And hWnd <> 0 Then
                         If temp <> "Start" Or temp = "Windows Sidebar" Or temp = "Slide Show" Or temp = "Feed Healines" Or temp = "Clock" Or temp = "AppBar Bullet" Then
@@ -411,7 +411,7 @@ Partial Public Class Form1
             Dim n_Elements As Integer = myarray.Length
             If n_Elements > 0 Then
                 For i = 1 To n_Elements - 1
-                    Dim temp As String = CType((myarray.GetValue(i)), String)
+                    Dim temp As String = myarray(i)
                     Dim hWnd As Integer = FindWindow(Nothing, temp)
                     If temp <> "Start" Or temp = "Windows Sidebar" Or temp = "Slide Show" Or temp = "Feed Healines" Or temp = "Clock" Or temp = "AppBar Bullet" Then
                         If hWnd <> int_ScreensaverWindowHandle Then
