@@ -443,6 +443,7 @@ Partial Public Class Form1
                             Me.Visible = True
                         Else
                             newtime = DsessiontimeUpdate
+                            newMB = dblInheritedMBLimit
 
                             ' The form is made visible again before logging off so the login
                             ' screen is shown after a declined disclaimer.
@@ -485,6 +486,7 @@ Partial Public Class Form1
                             Me.Visible = True
                         Else
                             newtime = DsessiontimeUpdate
+                            newMB = DsessionMBUpdate
                             Me.Visible = True
                             ' logoncontract sets g_username only on acceptance, so it is set here
                             ' before LogoffContract runs.

@@ -241,7 +241,7 @@ Public Class SessionTests
         Dim client = Form()
         Dim disclaimer = IO.Path.Combine(Application.StartupPath, "Disclaimer.rtf")
         IO.File.WriteAllText(disclaimer, "{\rtf1 Use this PC by the house rules.}")
-        Using server As New FakeServer("01", "YES,3600,0,0,0,0,FALSE,0,0,0")
+        Using server As New FakeServer("01", "YES,3600,0,0,0,0,TRUE,50000000,0,0")
             Try
                 LogOn(False, "ticket1", wait:=False)
                 Dim dlg = OpenForm(Of frmDisclaimer)()
@@ -253,7 +253,9 @@ Public Class SessionTests
                 LogOn(False, "ticket1", wait:=False)
                 dlg = OpenForm(Of frmDisclaimer)()
                 UI(Sub() dlg.btnDeny.PerformClick())
-                Assert.StartsWith("ticket1," & PC & ",", server.NextRequest("04"))
+                Dim record = server.NextRequest("04")
+                Assert.StartsWith("ticket1," & PC & ",", record)
+                Assert.EndsWith(",TRUE,50000000,0", record)
                 WaitFor(Function() Mode() = "Coverscreen" And client.Visible)
             Finally
                 IO.File.Delete(disclaimer)
